@@ -23,11 +23,9 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
-        Dim flg As Boolean = True
-
         ' An enabled DevCloseBtn is the only record that a board is open, so the board is closed
         ' only then.
-        If Me.DevCloseBtn.Enabled = flg Then
+        If Me.DevCloseBtn.Enabled Then
             Tusbins16o_Device_Close(CShort(Me.IDNUM.SelectedIndex))  'デバイスのクローズ
         End If
     End Sub
