@@ -7,7 +7,6 @@
 #include <stdlib.h>
 
 static int opened[16];
-static int outputs[16];
 
 static void logline(const char *fmt, ...)
 {
@@ -49,8 +48,7 @@ short Tusbins16o_Write(short id, int dat)
         logline("board %X out refused", id & 0xFFFF);
         return 1;
     }
-    outputs[id] = dat & 0xFFFF;
-    logline("board %X out %04X", id, outputs[id]);
+    logline("board %X out %04X", id, dat & 0xFFFF);
     return 0;
 }
 
